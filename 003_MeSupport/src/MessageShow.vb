@@ -234,10 +234,18 @@ Public Class MessageShow
 
     Private Sub Label_QUIT_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Label_QUIT.Click
         If _showQuit Then
+            _quitClicked = True
             Me.DialogResult = Windows.Forms.DialogResult.None
             Me.Close()
         End If
     End Sub
+
+    ' Closing a modal form turns a None result into Cancel, so the quit label's None is given back here.
+    Private _quitClicked As Boolean = False
+    Public Shadows Function ShowDialog() As DialogResult
+        Dim nResult As DialogResult = MyBase.ShowDialog()
+        Return If(_quitClicked, Windows.Forms.DialogResult.None, nResult)
+    End Function
 
     ''' <summary>
     ''' The cases compare control names as strings, so renaming a button silently drops its result.

@@ -212,7 +212,7 @@ Public Class Me_Utilities
     Public Shared Function MeUtilities_IsBitTRUE(sSequenzaBit As String, nBit As Integer) As Boolean
         If sSequenzaBit.Trim.Length < 0 Then Return Nothing
         Dim nInd As Integer = CType(sSequenzaBit.Trim.Length - 1 - nBit, Integer)
-        Return CType(IIf(CType(sSequenzaBit.Substring(nInd, 1), String) = CType("1", String), True, False), Boolean)
+        Return CType(IIf(CType(sSequenzaBit.Trim.Substring(nInd, 1), String) = CType("1", String), True, False), Boolean)
     End Function
     ''' <summary>
     ''' The result always has at least two digits, e.g. "1010" gives "0A". Invalid or empty input
@@ -1083,7 +1083,8 @@ Public Class Me_Utilities
         ' esegui il comando di stampa e attendi 20 secondi
         ' per la chiusura del programma di stampa
         printProcess.Start()
-        printProcess.CloseMainWindow()
+        ' Mono's CloseMainWindow sends SIGTERM, ending the reader before it prints: Windows only.
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then printProcess.CloseMainWindow()
         ' Waits at most 20 seconds; if the process is still running after that, it is killed.
         printProcess.WaitForExit(20000)
 
