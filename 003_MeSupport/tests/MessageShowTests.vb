@@ -49,10 +49,11 @@ Public Class MessageShowTests
     Public Sub EachModeShowsItsCaptionsAndReturnsThePressedButton(mode As MessageBoxButtons, captions As String, results As String)
         Dim expected = results.Split("|"c).Select(Function(r) CType([Enum].Parse(GetType(DialogResult), r), DialogResult)).ToArray()
         For i = 0 To expected.Length - 1
+            Dim n As Integer = i
             Dim shown As String = Nothing
             Using WhenOpen(Of MessageShow)(Sub(f)
                                                shown = String.Join("|", Buttons(f).Select(Function(b) b.Text))
-                                               Press(Buttons(f)(i))
+                                               Press(Buttons(f)(n))
                                            End Sub, Function(f) Buttons(f).Length > 0)
                 Assert.Equal(expected(i), Me_Utilities.ShowMsgBox("Prompt", "Title", mode, MessageBoxIcon.Question))
             End Using
