@@ -6,11 +6,12 @@ set -e
 here=$(cd "$(dirname "$0")" && pwd)
 out=$here/bin/run
 dotnet build "$here/MeSupport.Example.vbproj" -nologo -v q -o "$out" >&2
-[ -f "$out/libptyline.so" ] || gcc -shared -fPIC -O2 -o "$out/libptyline.so" "$here/../../stubs/ptyline/ptyline.c" -ldl
+ptyline=$(cd "$here/../../stubs/ptyline" && pwd)
+[ -f "$ptyline/libptyline.so" ] || gcc -shared -fPIC -O2 -o "$ptyline/libptyline.so" "$ptyline/ptyline.c" -ldl
 cd "$out"
 if [ "$1" = ports ]; then
     socat pty,raw,echo=0,link=COM3 pty,raw,echo=0,link=COM3.peer & trap "kill $! 2>/dev/null" EXIT
     while [ ! -e COM3 ]; do sleep 0.1; done
 fi
 display=(xvfb-run -a); [ -n "$DISPLAY" ] && display=()
-MONO_IOMAP=all "${display[@]}" env LD_PRELOAD="$out/libptyline.so" mono MeSupport.Example.exe "$@"
+MONO_IOMAP=all "${display[@]}" env LD_PRELOAD="$ptyline/libptyline.so" mono MeSupport.Example.exe "$@"
