@@ -105,6 +105,8 @@ namespace DTFR_Comunication
 
             public DTFR_IO()
             {
+                Dummy_ObjectCOM?.Dispose();
+                Dummy_PollingOnCOM?.Dispose();
                 Dummy_ObjectCOM = new SerialPort();
                 Dummy_PollingOnCOM = new System.Timers.Timer();
                 Dummy_PollingOnCOM.Elapsed += new System.Timers.ElapsedEventHandler(EVENTI_PollingOnCOM);
@@ -230,14 +232,16 @@ namespace DTFR_Comunication
                         if (!(Dummy_ObjectCOM.BytesToRead < INFOCMD_TXRX.nLenForAnalizeReceived))
                         {
                             bt_DataIn = new byte[Dummy_ObjectCOM.BytesToRead];
-                            nReadByte = strSerial.Read(bt_DataIn, 0, Convert.ToInt32(Dummy_ObjectCOM.BytesToRead));
+                            nReadByte = strSerial.Read(bt_DataIn, 0, bt_DataIn.Length);
                             break;
                         }
                         else
                         {
-                            GestioneTIMER(false, false);
-                            System.Threading.Thread.Sleep(nSleepBetweenBytesToRead);
-                            GestioneTIMER(true, false);
+                            // The timer started by the send keeps running while the reply comes in; once it
+                            // has fired (timeout raised) the short reply is given up.
+                            if (!TMR_IsSTART)
+                                return;
+                            System.Threading.Thread.Sleep(Math.Max(nSleepBetweenBytesToRead, 1));
                         }
                     }
 
@@ -394,6 +398,7 @@ namespace DTFR_Comunication
                     DTFR_IO.Dummy_ObjectCOM.Close();
                 }
                 DTFR_IO.Dummy_ObjectCOM.Dispose();
+                DTFR_IO.Dummy_PollingOnCOM.Dispose();
             }
             catch (Exception e)
             {

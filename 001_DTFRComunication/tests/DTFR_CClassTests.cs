@@ -60,12 +60,13 @@ namespace DTFR_Comunication.Tests
         }
 
         // Sends STX, cmd, data, ETX; the device reads it and answers with reply (none when null); returns what it read.
-        byte[] Send(char cmd, byte[] reply, int element = -1, int total = -1, bool async = false)
+        // The class waits for expected bytes, by default the reply's length.
+        byte[] Send(char cmd, byte[] reply, int element = -1, int total = -1, bool async = false, int expected = 0)
         {
             var tx = INFOCMD_TXRX;
             tx.bt_CmdIS = new byte[] { 0x02, (byte)cmd };
             tx.bt_DataToSEND = new byte[] { 0x02, (byte)cmd, 0x11, 0x03 };
-            tx.nLenForAnalizeReceived = reply?.Length ?? 3;
+            tx.nLenForAnalizeReceived = expected > 0 ? expected : reply?.Length ?? 3;
             tx.nNumberOfElement = element;
             tx.nNumberTOTALOfElements = total;
             dtfr.DTFRUSB_SendBytesToComPort(tx, async);
@@ -103,6 +104,17 @@ namespace DTFR_Comunication.Tests
             Next();
             Send('A', null);
             Assert.Equal("Timeout", Next(CLSRX_PollingOnCOM + 3000));
+        }
+
+        [Fact]
+        public void ShortReply_RaisesTimeoutAndTheNextReplyIsRead()
+        {
+            Open();
+            Next();
+            Send('A', new byte[] { 0x02, 0x41, 0x02, 0xAA }, expected: 8);
+            Assert.Equal("Timeout", Next(CLSRX_PollingOnCOM + 3000));
+            Send('A', Frame(0x41, 0x02, 0xAA, 0xAB));
+            Assert.Equal("Rx 4102AAAB", Next());
         }
 
         [Fact]
