@@ -65,9 +65,15 @@ Public Class MeUI_FileInF
                         gruppoCorrente = New MeUI_Gruppo(strLetto.Trim())
                         Me.Add(gruppoCorrente)
                     ElseIf strLetto.Contains("=") Then
-                        stringVetor = strLetto.Split(New Char() {"="c})
+                        ' Only the first "=" separates name and value; the value may hold more.
+                        stringVetor = strLetto.Split(New Char() {"="c}, 2)
                         nomeChiave = stringVetor(0).Trim()
                         valoreChiave = stringVetor(1).Trim()
+                        ' Keys before any group header go into a group with no name, written back first.
+                        If gruppoCorrente Is Nothing Then
+                            gruppoCorrente = New MeUI_Gruppo("")
+                            Me.Add(gruppoCorrente)
+                        End If
                         gruppoCorrente.Add(New MeUI_Chiave(nomeChiave, valoreChiave))
                     End If
                 Loop

@@ -392,8 +392,8 @@ Public Class Me_UIEnumeratePorts
     End Sub
     Private Sub GridView1_RowCellStyle(sender As Object, e As RowCellStyleEventArgs) Handles gridView1.RowCellStyle
         Dim bIsSELECT As Boolean = False
-        ' Row handle 0, which is COM 001, keeps the default style.
-        If e.RowHandle = 0 Then Return
+        ' Negative row handles, which hold no data row, keep the default style.
+        If e.RowHandle < 0 Then Return
         Try
             If gridView1.GetDataRow(e.RowHandle)(3).ToString.Trim.Length > 0 Then
                 Dim Hbits() As String = gridView1.GetDataRow(e.RowHandle)(3).ToString.Split(CChar("|"))
@@ -496,7 +496,7 @@ Public Class Me_UIEnumeratePorts
         _GetRiconoscimentoPortaAnnullata = False
         ' The port number is parsed from the row name: "COM 007" becomes " 007", which CInt turns
         ' into 7. Handlers run before DialogResult is set and the form closes.
-        RaiseEvent MEPORTS_SelectPORT(CInt(CStr(gridView1.GetDataRow(nRowSelected)(0)).Replace("COM", "")), CStr(gridView1.GetDataRow(nRowSelected)(1)), CStr(gridView1.GetDataRow(nRowSelected)(2)), _SetValueParameters)
+        RaiseEvent MEPORTS_SelectPORT(CInt(CStr(gridView1.GetDataRow(nRowSelected)(0)).Replace("COM", "")), CStr(gridView1.GetDataRow(nRowSelected)(2)), CStr(gridView1.GetDataRow(nRowSelected)(1)), _SetValueParameters)
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
@@ -511,6 +511,7 @@ Public Class Me_UIEnumeratePorts
         Dim nPort As String
         Dim bIsUSBDEV As Boolean = False
         Dim bWindows10 As Boolean = False
+        Dim bIsCOM_OK As Boolean = False
         PassoXTimer_Win32PnPEntity = False
         PassoXTimer_Win32SerialPort = False
         PassoXTimer_ERRORE = False
@@ -522,7 +523,8 @@ Public Class Me_UIEnumeratePorts
         GestioneTimer_TIMEOUT.Start()
         ' Any statement that fails below is skipped and the loop goes on. A device with an
         ' unreadable property, or a port name that CInt cannot convert, loses its entry but does
-        ' not stop the scan, and bReloadIsExecuted is still set at the end.
+        ' not stop the scan, and bReloadIsExecuted is still set at the end. The device test is
+        ' kept in bIsCOM_OK first: a failing If condition would go on into its body.
         On Error Resume Next
         ''''''''''''' Verifica Presenza Porte Note Dispositivi Abilitati '''''''''''''''
         Dim objCol As ManagementObjectCollection
@@ -539,7 +541,9 @@ Public Class Me_UIEnumeratePorts
                 If PassoXTimer_ERRORE = True Then Exit Sub '''''''''''''''' Blocca Lo Scodinamento Timer
                 ' Only devices whose name contains "(COM" and whose status contains "OK" are
                 ' taken.
-                If obj.Properties("Name").Value.ToString().ToUpper().Contains("(COM") AndAlso obj.Properties("Status").Value.ToString().ToUpper().Contains("OK") Then
+                bIsCOM_OK = False
+                bIsCOM_OK = obj.Properties("Name").Value.ToString().ToUpper().Contains("(COM") AndAlso obj.Properties("Status").Value.ToString().ToUpper().Contains("OK")
+                If bIsCOM_OK Then
                     sName = obj.Properties("Name").Value.ToString()
                     ' Takes the text after "(COM" and drops the closing bracket. For example, "USB
                     ' Serial Device (COM7)" gives "7)" and then "7".
@@ -560,7 +564,9 @@ Public Class Me_UIEnumeratePorts
         For Each obj In objCol
             ''''''''' Captures ''''''
             If PassoXTimer_ERRORE = True Then Exit Sub '''''''''''''''' Blocca Lo Scodinamento Timer
-            If obj.Properties("Name").Value.ToString().ToUpper().Contains("(COM") AndAlso obj.Properties("Status").Value.ToString().ToUpper().Contains("OK") Then
+            bIsCOM_OK = False
+            bIsCOM_OK = obj.Properties("Name").Value.ToString().ToUpper().Contains("(COM") AndAlso obj.Properties("Status").Value.ToString().ToUpper().Contains("OK")
+            If bIsCOM_OK Then
                 sName = obj.Properties("Name").Value.ToString()
                 nPort = obj.Properties("Name").Value.ToString().Substring(obj.Properties("Name").Value.ToString.IndexOf("(COM") + 4)
                 nPort = nPort.TrimEnd(CChar(")"))

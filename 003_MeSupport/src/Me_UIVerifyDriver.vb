@@ -163,7 +163,7 @@ Public Class Me_UIVerifyDriver
         Try
             ' 'GESTIONE COMPORT 
             '------------------
-            Dim Key, SubKey As Microsoft.Win32.RegistryKey
+            Dim Key As Microsoft.Win32.RegistryKey = Nothing, SubKey As Microsoft.Win32.RegistryKey
             Dim iCom As Integer = -1
             Dim listaCom() As String = {}
             Dim i As Integer
@@ -183,7 +183,7 @@ Public Class Me_UIVerifyDriver
                 Key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(sConfigProtocolValueItem_0, False)
                 If Not Key Is Nothing Then
 
-                    listaCom = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(sConfigProtocolValueItem_0).GetSubKeyNames()
+                    listaCom = Key.GetSubKeyNames()
 
                     If listaCom.Length > 0 Then
                         For i = 0 To listaCom.Length - 1
@@ -223,7 +223,7 @@ Public Class Me_UIVerifyDriver
                                             End If
                                         End If
                                     End If
-
+                                    SubKey.Close()
                                 End If
 
                                 For w = 0 To CompareValueEquals.Length - 1
@@ -238,6 +238,7 @@ Public Class Me_UIVerifyDriver
             Catch ex As Exception
                 d = 0
             Finally
+                If Key IsNot Nothing Then Key.Close()
                 Microsoft.Win32.Registry.LocalMachine.Close()
                 If d > 0 Then RegExists = True
             End Try
@@ -262,7 +263,8 @@ Public Class Me_UIVerifyDriver
             If Key Is Nothing Then
                 RegistryGetString = ""
             Else
-                RegistryGetString = Key.GetValue(sSubKey).ToString
+                RegistryGetString = Key.GetValue(sSubKey, "").ToString
+                Key.Close()
             End If
 
             Microsoft.Win32.Registry.LocalMachine.Close()

@@ -9,6 +9,7 @@ Module VerifySO
     End Function
 
     Public Function IsRunningOnXP() As Boolean
-        Return System.Environment.OSVersion.Version.Major >= 5
+        Return ((System.Environment.OSVersion.Version.Major > 5) _
+                    Or (System.Environment.OSVersion.Version.Major = 5) And System.Environment.OSVersion.Version.Minor >= 1)
     End Function
 End Module

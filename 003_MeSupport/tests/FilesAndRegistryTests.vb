@@ -32,12 +32,13 @@ Public Class FilesAndRegistryTests
     <Fact>
     Public Sub InfFileKeepsGroupBracketsSkipsCommentsAndSavesWhatItRead()
         Dim f As String = Path.GetTempFileName()
-        File.WriteAllLines(f, {"; settings", "[Rete]", "Host = 127.0.0.1", ";Port=1", "Port=5000", "", "[Log]", "Level=2"})
+        ' A key before any group lands in a group with no name; only a key's first "=" ends its name.
+        File.WriteAllLines(f, {"; settings", "Top=1", "[Rete]", "Host = 127.0.0.1", "Expr=x=1", ";Port=1", "Port=5000", "", "[Log]", "Level=2"})
         Try
             Dim inf As New MeUI_FileInF(f)
             inf.Carica()
             inf.Carica()
-            Assert.Equal("[Rete] Host=127.0.0.1 Port=5000 [Log] Level=2", Dump(inf))
+            Assert.Equal(" Top=1 [Rete] Host=127.0.0.1 Expr=x=1 Port=5000 [Log] Level=2", Dump(inf))
             Assert.Null(inf.GetGruppoByNome("Rete"))
             Assert.Equal("5000", inf.GetGruppoByNome("[Rete]").GetChiaveByNome("Port").Valore)
             Assert.Null(inf.GetGruppoByNome("[Log]").GetChiaveByNome("Port"))
@@ -46,7 +47,7 @@ Public Class FilesAndRegistryTests
             Assert.DoesNotContain(";", File.ReadAllText(f))
             Dim back As New MeUI_FileInF(f)
             back.Carica()
-            Assert.Equal("[Rete] Host=127.0.0.1 Port=5000 [Log] Level=3", Dump(back))
+            Assert.Equal(" Top=1 [Rete] Host=127.0.0.1 Expr=x=1 Port=5000 [Log] Level=3", Dump(back))
             ' With nothing loaded, Salva leaves the file as it is.
             Dim before As String = File.ReadAllText(f)
             Call New MeUI_FileInF(f).Salva()
@@ -70,14 +71,18 @@ Public Class FilesAndRegistryTests
             Do Until File.Exists(Path.Combine(up.FullName, "stubs", "AcroRd32.exe"))
                 up = up.Parent
             Loop
-            Using k As Microsoft.Win32.RegistryKey = root.CreateSubKey("acrobat\shell\open\command")
-                k.SetValue("", """" & Path.Combine(up.FullName, "stubs", "AcroRd32.exe") & """ /p /h ""%1""")
-            End Using
             Environment.SetEnvironmentVariable("ACRORD32_SPOOL", Path.Combine(dir, "spool"))
-            Me_Utilities.MeUtilities_PrintPDFDocument(pdf)
+            ' The reader as installed, then under another name and letter case.
+            File.Copy(Path.Combine(up.FullName, "stubs", "AcroRd32.exe"), Path.Combine(dir, "PdfReader.EXE"))
+            For Each reader In {Path.Combine(up.FullName, "stubs", "AcroRd32.exe"), Path.Combine(dir, "PdfReader.EXE")}
+                Using k As Microsoft.Win32.RegistryKey = root.CreateSubKey("acrobat\shell\open\command")
+                    k.SetValue("", """" & reader & """ /p /h ""%1""")
+                End Using
+                Me_Utilities.MeUtilities_PrintPDFDocument(pdf)
+            Next
             Dim jobs As String() = Directory.GetFiles(Path.Combine(dir, "spool"))
-            Assert.Single(jobs)
-            Assert.Equal(File.ReadAllText(pdf), File.ReadAllText(jobs(0)))
+            Assert.Equal(2, jobs.Length)
+            Assert.All(jobs, Sub(j) Assert.Equal(File.ReadAllText(pdf), File.ReadAllText(j)))
         Finally
             root.DeleteSubKeyTree("acrobat", False)
             Environment.SetEnvironmentVariable("ACRORD32_SPOOL", Nothing)

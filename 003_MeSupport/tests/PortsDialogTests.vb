@@ -50,7 +50,7 @@ Public Class PortsDialogTests
     Private Function Run(act As Action(Of Me_UIEnumeratePorts, GridView), Optional dlg As Me_UIEnumeratePorts = Nothing) As Me_UIEnumeratePorts
         dlg = If(dlg, New Me_UIEnumeratePorts)
         dlg.MEPORTS_SetValueParameters = Params
-        AddHandler dlg.MEPORTS_SelectPORT, Sub(n, a, b, p) _selected = n & "|" & a & "|" & b & "|" & String.Join(",", p)
+        AddHandler dlg.MEPORTS_SelectPORT, Sub(n, hwID, desc, p) _selected = n & "|" & hwID & "|" & desc & "|" & String.Join(",", p)
         Dim grid = CType(dlg.Controls.Find("gridControl1", True)(0), GridControl)
         Using WhenOpen(Of Me_UIEnumeratePorts)(Sub(d)
                                                    act(d, CType(grid.MainView, GridView))
@@ -104,7 +104,7 @@ Public Class PortsDialogTests
         Assert.Equal($"COM 001..COM 200;COM 003={com3},{com3},0|0|0;COM 005={_folder}/missing,{_folder}/missing,0|0|1;COM 007=pty7,{com7},0|0|0", rows)
         Assert.Equal($"{_folder}/missing|9600,N,8,1,NONE|This port is already in use ?|-", com5)
         Assert.Equal("pty7|9600,N,8,1,NONE||Select: COM 007", com7Shown)
-        Assert.Equal($"7|pty7|{com7}|9600,N,8,1,NONE", _selected)
+        Assert.Equal($"7|{com7}|pty7|9600,N,8,1,NONE", _selected)
     End Sub
 
     ' A port that cannot be opened is in use: neither its Select handler nor a double-click takes it; Cancel returns No.
@@ -151,6 +151,6 @@ Public Class PortsDialogTests
             Call New Me_UIEnumeratePorts With {.MEPORTS_IsSelectSystemPorts = False, .MEPORTS_IsUseVMI_PnpEntity = False}.Dispose()
         End Try
         Assert.Equal($"{com1}  [System Port]|9600,N,8,1,NONE||Select: COM 001", allowed)
-        Assert.Equal($"1|{com1}  [System Port]|{com1}|9600,N,8,1,NONE", _selected)
+        Assert.Equal($"1|{com1}|{com1}  [System Port]|9600,N,8,1,NONE", _selected)
     End Sub
 End Class

@@ -20,6 +20,9 @@ Public Class UtilitiesTests
         Assert.True(Me_Utilities.MeUtilities_IsBitTRUE("0100", 2))
         Assert.False(Me_Utilities.MeUtilities_IsBitTRUE("0100", 0))
         Assert.True(Me_Utilities.MeUtilities_IsBitTRUE(" 0100 ", 2))
+        ' The low word keeps bit 15, read as Int16.
+        Assert.Equal(CShort(-1), Me_Utilities.MeUtilities_IntLoWord(&HFFFF))
+        Assert.Equal(Short.MinValue, Me_Utilities.MeUtilities_IntLoWord(&H18000))
     End Sub
 
     <Fact>
@@ -63,8 +66,8 @@ Public Class UtilitiesTests
         Assert.True(Me_Utilities.MeUtilities_IsDataContainACK(New Byte() {2, 6, 3}))
         Assert.False(Me_Utilities.MeUtilities_IsDataContainACK(New Byte() {2, 33, 3}))
         Assert.False(Me_Utilities.MeUtilities_IsDataContainACK(Nothing))
-        Assert.True(Me_Utilities.MeUtilities_IsDataContainNAK(New Byte() {2, 33}))
-        Assert.False(Me_Utilities.MeUtilities_IsDataContainNAK(New Byte() {2, 6}))
+        Assert.True(Me_Utilities.MeUtilities_IsDataContainNAK(New Byte() {2, 21}))
+        Assert.False(Me_Utilities.MeUtilities_IsDataContainNAK(New Byte() {2, 33}))
         Assert.False(Me_Utilities.MeUtilities_IsDataContainNAK(Nothing))
     End Sub
 
@@ -90,7 +93,14 @@ Public Class UtilitiesTests
         Assert.Equal("42", Me_Utilities.MeUtilities_RetryValueToQuery(42, False))
         Assert.Equal("True", Me_Utilities.MeUtilities_RetryValueToQuery(True, False))
         Dim dt As New DateTime(2024, 3, 5, 14, 7, 9)
-        Assert.Equal("#" & CStr(dt) & "#", Me_Utilities.MeUtilities_RetryValueToQuery(dt, False))
+        ' Date literals are month first, also under a day-first culture.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+        Try
+            Assert.Equal("#03/05/2024 14:07:09#", Me_Utilities.MeUtilities_RetryValueToQuery(dt, False))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
         Assert.Equal("'" & dt.ToLongTimeString & "'", Me_Utilities.MeUtilities_RetryValueToQuery(dt, False, True))
         For Each o As Object In New Object() {Nothing, DBNull.Value, 42L, 3.5D, 2.5}
             Assert.Equal("' '", Me_Utilities.MeUtilities_RetryValueToQuery(o, False))

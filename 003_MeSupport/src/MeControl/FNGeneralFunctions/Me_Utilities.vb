@@ -29,7 +29,8 @@ Public Class Me_Utilities
     ''' return the same key.
     ''' </summary>
     Public Shared Function MeUtilities_RetryCalcUniqueKey() As String
-        Return Format(System.DateTime.Now.Day, "00") & Format(System.DateTime.Now.Month, "00") & Format(System.DateTime.Now.Year, "0000") & Format(System.DateTime.Now.Hour, "00") & Format(System.DateTime.Now.Minute, "00") & Format(System.DateTime.Now.Second, "00")
+        Dim dNow As DateTime = System.DateTime.Now
+        Return Format(dNow.Day, "00") & Format(dNow.Month, "00") & Format(dNow.Year, "0000") & Format(dNow.Hour, "00") & Format(dNow.Minute, "00") & Format(dNow.Second, "00")
     End Function
 
     ''' <summary>
@@ -55,8 +56,11 @@ Public Class Me_Utilities
     Public Shared Function MeUtilities_IntHiWord(ByVal word As UInteger) As UInt16
         Return CType((word >> 16), UInt16)
     End Function
+    ''' <summary>
+    ''' The low 16 bits read as Int16, so &amp;HFFFF gives -1 and &amp;H8000 gives -32768.
+    ''' </summary>
     Public Shared Function MeUtilities_IntLoWord(ByVal word As Integer) As Int16
-        Return CType(word And &H7FFF, Int16)
+        Return CType((word << 16) >> 16, Int16)
     End Function
     ''' <summary>
     ''' The shift keeps the sign, so the result always fits Int16, e.g. -65536 gives -1.
@@ -113,6 +117,7 @@ Public Class Me_Utilities
     ''' the Timer throws.
     ''' </summary>
     Public Shared Sub MeUtilities_SleepSec(ByVal MilliSec As Integer)
+        RemoveHandler myTimer.Tick, AddressOf TimerEventProcessor
         AddHandler myTimer.Tick, AddressOf TimerEventProcessor
         exitFlag = False
         myTimer.Interval = MilliSec
@@ -306,10 +311,11 @@ Public Class Me_Utilities
         Try
             key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(_sRegistryValue, True)
             If key Is Nothing Then
-                key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(_sRegistryValue)
+                Microsoft.Win32.Registry.CurrentUser.CreateSubKey(_sRegistryValue).Close()
                 key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(_sRegistryValue, True)
             End If
             key.SetValue(sNameKey, Value)
+            key.Close()
             Microsoft.Win32.Registry.CurrentUser.Close()
         Catch ex As Exception
 
@@ -326,6 +332,7 @@ Public Class Me_Utilities
             key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(_sRegistryValue)
             If key IsNot Nothing Then
                 Value = CType(key.GetValue(sNameKey), String)
+                key.Close()
                 Microsoft.Win32.Registry.CurrentUser.Close()
             Else
                 If bRetNothingIfIsNothing Then
@@ -362,6 +369,7 @@ Public Class Me_Utilities
                 Else
                     If Not IsNumeric(sValueRegistry) Then
                         WriteRegistryValue(_sRegistryValue, sValueTypeNotifyMessage, "0")
+                        sValueRegistry = "0"
                     End If
                     If CType(sValueRegistry, Integer) = -1 Then
                         bNotVIsualization_Warning = False
@@ -571,9 +579,9 @@ Public Class Me_Utilities
                         sReturn = "'" & MeUtilities_FormatFiledWithTypeORRetryDefault(oObject, System.TypeCode.String, " ") & "'"
                     Case CType("System.DateTime", String)
                         If Not bRetryOnlyTimeString Then
-                            ' Dates use #...# delimiters and are written in the current culture's
-                            ' date format.
-                            sReturn = "#" & CType(oObject, DateTime) & "#"
+                            ' Dates use #...# delimiters and are written month first
+                            ' (MM/dd/yyyy HH:mm:ss), as date literals are read, whatever the culture.
+                            sReturn = "#" & CType(oObject, DateTime).ToString("MM/dd/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "#"
                         Else
                             sReturn = "'" & CType(oObject, DateTime).ToLongTimeString & "'"
                         End If
@@ -893,8 +901,8 @@ Public Class Me_Utilities
     Public Shared Function MeUtilities_IsDataContainNAK(sDataValue() As Byte) As Boolean
         Dim bRet As Boolean = False
         Try
-            ' Same test, for the value 33.
-            bRet = (Array.Find(sDataValue, Function(xValue As Byte) xValue = 33) <> 0)
+            ' Same test, for the value 21 (NAK).
+            bRet = (Array.Find(sDataValue, Function(xValue As Byte) xValue = 21) <> 0)
         Catch ex As ArgumentNullException
             bRet = False
         End Try
@@ -1027,7 +1035,7 @@ Public Class Me_Utilities
         End Try
     End Sub
     Public Shared Function MeUtilities_IsEMAILCorrect(ByVal sEmailAddress As String) As Boolean
-        Dim sEpattern As String = "^([\w-\.]+)@((\[[0-9]{1,3}\.[0-9]{1,3}\.)|(([\w-]+\.)+))([a-zA-z]{2,4}|[0-9]{1,3})(\]?)$"
+        Dim sEpattern As String = "^([\w-\.]+)@((\[[0-9]{1,3}\.[0-9]{1,3}\.)|(([\w-]+\.)+))([a-zA-Z]{2,4}|[0-9]{1,3})(\]?)$"
         ' Throws on Nothing.
         Return System.Text.RegularExpressions.Regex.IsMatch(sEmailAddress, sEpattern)
     End Function
@@ -1093,11 +1101,12 @@ Public Class Me_Utilities
         If Not printProcess.HasExited Then
             printProcess.Kill()
         End If
+        printProcess.Dispose()
     End Sub
     Private Shared Function GetAcrobatPath() As String
         ' Reads the default value of HKCR\acrobat\shell\open\command, strips every quote and cuts
-        ' the text right after "AcroRd32.exe", which drops the arguments. Returns "" when the
-        ' value does not exist.
+        ' the text right after the first ".exe" in any letter case, which drops the arguments.
+        ' Returns "" when the value does not exist.
         Dim o As Object = My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\" + "acrobat\" + "shell\" + "open\" + "command", "", Nothing)
 
         If o IsNot Nothing Then
@@ -1109,7 +1118,7 @@ Public Class Me_Utilities
                 s = s.Remove(index, 1)
             Loop
 
-            Return s.Substring(0, s.IndexOf("AcroRd32.exe") + "AcroRd32.exe".Length)
+            Return s.Substring(0, s.IndexOf(".exe", StringComparison.OrdinalIgnoreCase) + ".exe".Length)
         End If
 
         Return String.Empty
