@@ -121,7 +121,7 @@ namespace DTFR_Comunication
             {
                 bool bPositive = true;
                 byte[] bt_Data;
-                int sStartIndex = 0, sEndIndex = 0;
+                int nStartIndex = 0, nEndIndex = 0;
                 string sERROR = "";
 
                 if (bt_DataValue.Length > 3)
@@ -139,18 +139,18 @@ namespace DTFR_Comunication
                             bt_Data = new byte[bt_DataValue.Length - 2];
                             Array.Copy(bt_DataValue, bt_Data, bt_DataValue.Length - 2);
                         }
-                        sStartIndex = 0;
-                        sEndIndex = bt_Data.Length;
-                        if (bt_Data[0] == (byte)0x02)
+                        nStartIndex = 0;
+                        nEndIndex = bt_Data.Length;
+                        if (bt_Data[0] == 0x02)
                         {
-                            sStartIndex = 1;
-                            sEndIndex--;
+                            nStartIndex = 1;
+                            nEndIndex--;
                         }
                         if (bt_Data[bt_Data.Length - 1] == 0x03)
-                            sEndIndex--;
+                            nEndIndex--;
 
-                        bt_DataValue = new byte[sEndIndex];
-                        Array.ConstrainedCopy(bt_Data, sStartIndex, bt_DataValue, 0, sEndIndex);
+                        bt_DataValue = new byte[nEndIndex];
+                        Array.ConstrainedCopy(bt_Data, nStartIndex, bt_DataValue, 0, nEndIndex);
 
                     }
                     catch (System.ArgumentNullException e)
@@ -216,7 +216,6 @@ namespace DTFR_Comunication
             private static void EVENTI_ObjectCOM_DataReceived(object sender, SerialDataReceivedEventArgs e)
             {
                 byte[] bt_DataIn = new byte[1035];
-                Encoding encod = Encoding.ASCII;
                 System.IO.Stream strSerial;
                 int nReadByte = 0;
                 string sERROR = "";
@@ -290,15 +289,15 @@ namespace DTFR_Comunication
                     if (bt_DataIn.Length > 3)
                     {
                         /*++++++++NO MORE AN ANALYZE DATA++++++++*/
-                        if (INFOCMD_TXRX.bt_CmdIS[1] == (byte)'P')
+                        if (INFOCMD_TXRX.bt_CmdIS[1] == 'P')
                         {
-                            ushort temp = (ushort)(bt_DataIn[1] + bt_DataIn[2] * 256);
-                            Array.Resize(ref bt_DataIn, temp + 1 + 2);//+CRC+GUS+MULTISTREAM
+                            ushort nDataLength = (ushort)(bt_DataIn[1] + bt_DataIn[2] * 256);
+                            Array.Resize(ref bt_DataIn, nDataLength + 1 + 2);//+CRC+GUS+MULTISTREAM
                         }
                         else
                         {
-                            ushort temp = (ushort)bt_DataIn[1];
-                            Array.Resize(ref bt_DataIn, temp + 1 + 1);//+CRC+GUS+MULTISTREAM
+                            ushort nDataLength = bt_DataIn[1];
+                            Array.Resize(ref bt_DataIn, nDataLength + 1 + 1);//+CRC+GUS+MULTISTREAM
                         }
 
                         INFOCMD_TXRX.bt_DataToRECEIVE = bt_DataIn;
@@ -458,7 +457,7 @@ namespace DTFR_Comunication
         public DTFR_CClass()
         {
             bCommandINFOCMDTXRS_Waiting = false;
-            DTFR_IO dummy_ClassIO = new DTFR_IO();
+            new DTFR_IO();
             DTFR_IO.Initialize_INFOCMD_TXRX();
             ComponentIsInitialize = true;
 
@@ -698,11 +697,10 @@ namespace DTFR_Comunication
                 }
 
             }
-            catch (Exception ex)
+            catch (Exception)
             {
                 DTFR_IO.DMCP_OkConnect = false;
                 DTFR_IO.GestioneTIMER(false, false);
-                string _ex = ex.Message;
                 DTFRUSB_GenericERROR("[ERRORCOMUNICATION:01]");
                 if (DTFRUSBEVNT_StatusComunicationPort != null)
                     DTFRUSBEVNT_StatusComunicationPort(false);
@@ -760,11 +758,10 @@ namespace DTFR_Comunication
                 }
 
             }
-            catch (Exception ex)
+            catch (Exception)
             {
                 DTFR_IO.DMCP_OkConnect = false;
                 DTFR_IO.GestioneTIMER(false, false);
-                string _ex = ex.Message;
                 DTFRUSB_GenericERROR("[ERRORCOMUNICATION:01]");
                 if (DTFRUSBEVNT_StatusComunicationPort != null)
                     DTFRUSBEVNT_StatusComunicationPort(false);
