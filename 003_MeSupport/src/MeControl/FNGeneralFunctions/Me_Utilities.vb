@@ -17,7 +17,7 @@ Public Class Me_Utilities
     Shared exitFlag As Boolean = False
 #End Region 'DECLARATION
 
-#Region "Function MeControl.NoteGeneralFunctionts.Me_Utilities"
+#Region "Function MeControl.FNGeneralFunctions.Me_Utilities"
 
     Private Shared Sub TimerEventProcessor(ByVal myObject As Object, ByVal myEventArgs As EventArgs)
         myTimer.Stop()
@@ -151,7 +151,7 @@ Public Class Me_Utilities
             Bits(ind) = False
         Next
         For ind = 0 To sBItMaskBit.Length - 1
-            If CType(sBItMaskBit.Substring(ind, 1), String) = CType("1", String) Then
+            If sBItMaskBit.Substring(ind, 1) = "1" Then
                 Bits(ind) = True
                 nCountMask += 1
             End If
@@ -160,7 +160,7 @@ Public Class Me_Utilities
             Dim nCount As Integer = 0
             For ind = 0 To Bits.Length - 1
                 If Bits(ind) = True Then
-                    If CType(sBIt.Substring(ind, 1), String) = CType("1", String) Then
+                    If sBIt.Substring(ind, 1) = "1" Then
                         nCount += 1
                     End If
                 End If
@@ -189,7 +189,7 @@ Public Class Me_Utilities
         Dim Bits(_nLengthValue - 1) As Boolean
         For ind = 0 To _nLengthValue - 1
             Bits(ind) = False
-            If CType(sBItMaskBit.Substring(ind, 1), String) = CType("1", String) Then
+            If sBItMaskBit.Substring(ind, 1) = "1" Then
                 Bits(ind) = True
             End If
         Next
@@ -216,8 +216,8 @@ Public Class Me_Utilities
     ''' </summary>
     Public Shared Function MeUtilities_IsBitTRUE(sSequenzaBit As String, nBit As Integer) As Boolean
         If sSequenzaBit.Trim.Length < 0 Then Return Nothing
-        Dim nInd As Integer = CType(sSequenzaBit.Trim.Length - 1 - nBit, Integer)
-        Return CType(IIf(CType(sSequenzaBit.Trim.Substring(nInd, 1), String) = CType("1", String), True, False), Boolean)
+        Dim nInd As Integer = sSequenzaBit.Trim.Length - 1 - nBit
+        Return sSequenzaBit.Trim.Substring(nInd, 1) = "1"
     End Function
     ''' <summary>
     ''' The result always has at least two digits, e.g. "1010" gives "0A". Invalid or empty input
@@ -225,9 +225,8 @@ Public Class Me_Utilities
     ''' </summary>
     Public Shared Function MeUtilities_RetryHexFromBinary(vBinaryValue As String) As String
         Dim sRet As String = "00"
-        Dim szBin As String = vBinaryValue
         Try
-            sRet = Hex(Convert.ToInt32(szBin, 2))
+            sRet = Hex(Convert.ToInt32(vBinaryValue, 2))
             If sRet.Trim.Length = 1 Then sRet = "0" & sRet
         Catch ex As Exception
             sRet = "00"
@@ -351,7 +350,7 @@ Public Class Me_Utilities
     ''' second display on, the user is asked whether to stop the message, and "Yes" stores -1.
     ''' </summary>
     Public Shared Function ShowMsgBox(sMessaggio As String, sTitoloMessaggio As String, Optional _mbButtons As Windows.Forms.MessageBoxButtons = MessageBoxButtons.OK, Optional _mbIcon As Windows.Forms.MessageBoxIcon = MessageBoxIcon.Exclamation, Optional _sValueTypeNotifyMessage As String = "", Optional _sRegistryValue As String = "Software\SylaLor Free Manager", Optional _sMessageToSwowIfLast As String = "WARNINGINTERFACE_STOPREPETITIVEPOSTS", Optional _cColorTitoloMessaggio As Color = Nothing, Optional _sTestoBottoni As String = "Yes|No|Cancel|Ok|Abort|Retry(*)", Optional _nButtonDefault As Integer = 3, Optional _ViewAdminIcon As Boolean = False, Optional _bShowQuitButton As Boolean = True) As DialogResult
-        Dim bNotVIsualization_Warning As Boolean = True
+        Dim bShowWarning As Boolean = True
         Dim sValueRegistry As String = ""
         Dim sValueTypeNotifyMessage As String = ""
         Dim sMessageToSwowIfLast As String = ""
@@ -372,14 +371,14 @@ Public Class Me_Utilities
                         sValueRegistry = "0"
                     End If
                     If CType(sValueRegistry, Integer) = -1 Then
-                        bNotVIsualization_Warning = False
+                        bShowWarning = False
                     End If
                 End If
             End If
         End If
         ' A stored -1 means the user asked to stop this message. The dialog is not shown and OK is
         ' returned, so callers cannot tell a silenced message from one the user confirmed.
-        If Not bNotVIsualization_Warning Then
+        If Not bShowWarning Then
             Return DialogResult.OK
         Else
             ' The sentinel button text is replaced by the captions from MAIN_DEFAULTSHOWMESSAGE
@@ -491,7 +490,7 @@ Public Class Me_Utilities
     End Function
     ''' <summary>
     ''' The input layout is YYYYMMDD: characters 0-3 are the year, 4-5 the month and 6-7 the day.
-    ''' The result is DD/MM/YYYY, and nIn_YYYY here holds the day while nIn_DD holds the year.
+    ''' The result is DD/MM/YYYY.
     ''' </summary>
     Public Shared Function MeUtilities_ConvertStrDateToDateString(str_YYYYMMDD As String) As String
         Dim sDate As String = Now.ToShortDateString
@@ -503,10 +502,10 @@ Public Class Me_Utilities
                 ' A string of 1 to 7 characters makes Substring throw. The error is shown and
                 ' today's short date is returned.
                 If (str_YYYYMMDD.Trim.Length > 0 And str_YYYYMMDD.Trim.Length <= 8) Then
-                    nIn_YYYY = Convert.ToInt32(CType(str_YYYYMMDD.Substring(6, 2), String))
-                    nIn_MM = Convert.ToInt32(CType(str_YYYYMMDD.Substring(4, 2), String))
-                    nIn_DD = Convert.ToInt32(CType(str_YYYYMMDD.Substring(0, 4), String))
-                    sDate = Format(nIn_YYYY, "00") & "/" & Format(nIn_MM, "00") & "/" & Format(nIn_DD, "0000")
+                    nIn_DD = Convert.ToInt32(str_YYYYMMDD.Substring(6, 2))
+                    nIn_MM = Convert.ToInt32(str_YYYYMMDD.Substring(4, 2))
+                    nIn_YYYY = Convert.ToInt32(str_YYYYMMDD.Substring(0, 4))
+                    sDate = Format(nIn_DD, "00") & "/" & Format(nIn_MM, "00") & "/" & Format(nIn_YYYY, "0000")
                 End If
             End If
         Catch ex As Exception
@@ -515,8 +514,7 @@ Public Class Me_Utilities
         Return sDate
     End Function
     ''' <summary>
-    ''' Same YYYYMMDD layout; nIn_DD is passed as the year and nIn_YYYY as the day. Invalid input
-    ''' shows the error and returns Now.
+    ''' Same YYYYMMDD layout. Invalid input shows the error and returns Now.
     ''' </summary>
     Public Shared Function MeUtilities_ConvertStrDateToDateTime(str_YYYYMMDD As String) As DateTime
         Dim dtDate As DateTime = Now
@@ -526,10 +524,10 @@ Public Class Me_Utilities
             Dim nIn_DD As Integer = 0
             If TypeOf (str_YYYYMMDD) Is String Then
                 If (str_YYYYMMDD.Trim.Length > 0 And str_YYYYMMDD.Trim.Length <= 8) Then
-                    nIn_YYYY = Convert.ToInt32(CType(str_YYYYMMDD.Substring(6, 2), String))
-                    nIn_MM = Convert.ToInt32(CType(str_YYYYMMDD.Substring(4, 2), String))
-                    nIn_DD = Convert.ToInt32(CType(str_YYYYMMDD.Substring(0, 4), String))
-                    dtDate = New DateTime(nIn_DD, nIn_MM, nIn_YYYY)
+                    nIn_DD = Convert.ToInt32(str_YYYYMMDD.Substring(6, 2))
+                    nIn_MM = Convert.ToInt32(str_YYYYMMDD.Substring(4, 2))
+                    nIn_YYYY = Convert.ToInt32(str_YYYYMMDD.Substring(0, 4))
+                    dtDate = New DateTime(nIn_YYYY, nIn_MM, nIn_DD)
                 End If
             End If
         Catch ex As Exception
@@ -549,11 +547,11 @@ Public Class Me_Utilities
             Dim nIn_DD As Integer = 0
             If TypeOf (str_YYYYMMDD) Is String Then
                 If (str_YYYYMMDD.Trim.Length > 0 And str_YYYYMMDD.Trim.Length <= 8) Then
-                    nIn_YYYY = Convert.ToInt32(CType(str_YYYYMMDD.Substring(6, 2), String))
-                    nIn_MM = Convert.ToInt32(CType(str_YYYYMMDD.Substring(4, 2), String))
-                    nIn_DD = Convert.ToInt32(CType(str_YYYYMMDD.Substring(0, 4), String))
+                    nIn_DD = Convert.ToInt32(str_YYYYMMDD.Substring(6, 2))
+                    nIn_MM = Convert.ToInt32(str_YYYYMMDD.Substring(4, 2))
+                    nIn_YYYY = Convert.ToInt32(str_YYYYMMDD.Substring(0, 4))
                     str_Time = str_Time.Replace(".", ":")
-                    sDate = Format(nIn_YYYY, "00") & "/" & Format(nIn_MM, "00") & "/" & Format(nIn_DD, "0000") & " " & str_Time
+                    sDate = Format(nIn_DD, "00") & "/" & Format(nIn_MM, "00") & "/" & Format(nIn_YYYY, "0000") & " " & str_Time
                 End If
             End If
         Catch ex As Exception
@@ -573,11 +571,11 @@ Public Class Me_Utilities
             If IsDBNull(oObject) Or oObject Is Nothing Then
                 sReturn = "' '"
             Else
-                Dim oTipo As Type = CType(oObject.GetType, Type)
+                Dim oTipo As Type = oObject.GetType
                 Select Case oTipo.FullName
-                    Case CType("System.String", String)
+                    Case "System.String"
                         sReturn = "'" & MeUtilities_FormatFiledWithTypeORRetryDefault(oObject, System.TypeCode.String, " ") & "'"
-                    Case CType("System.DateTime", String)
+                    Case "System.DateTime"
                         If Not bRetryOnlyTimeString Then
                             ' Dates use #...# delimiters and are written month first
                             ' (MM/dd/yyyy HH:mm:ss), as date literals are read, whatever the culture.
@@ -585,9 +583,9 @@ Public Class Me_Utilities
                         Else
                             sReturn = "'" & CType(oObject, DateTime).ToLongTimeString & "'"
                         End If
-                    Case CType("System.Boolean", String)
+                    Case "System.Boolean"
                         sReturn = CType(oObject, Boolean)
-                    Case CType("System.Int32", String)
+                    Case "System.Int32"
                         sReturn = CType(oObject, String)
                     Case Else
                         sReturn = "' '"
@@ -733,10 +731,10 @@ Public Class Me_Utilities
         Dim sRet As String = StrDup(Math.Max(sBinaryValue.Length - 1, 0), "0")
         If Not sBinaryValue.Trim.Length > 0 Then Return sRet
         If sNewValue.Trim.Length <= 0 OrElse sNewValue.Trim.Length > 1 Then Return sBinaryValue
-        Dim nInd As Integer = CType(sBinaryValue.Trim.Length - 1 - nBit, Integer)
+        Dim nInd As Integer = sBinaryValue.Trim.Length - 1 - nBit
         sRet = ""
         ' The string is built backwards and reversed at the end.
-        For In1 As Integer = CType(sBinaryValue.Trim.Length - 1, Integer) To 0 Step -1
+        For In1 As Integer = sBinaryValue.Trim.Length - 1 To 0 Step -1
             If In1 = nInd Then
                 sRet &= sNewValue
             Else
@@ -1229,7 +1227,7 @@ Public Class Me_Utilities
         Return sRet
     End Function
 
-#End Region 'Function MeControl.NoteGeneralFunctionts.Me_Utilities
+#End Region 'Function MeControl.FNGeneralFunctions.Me_Utilities
 
 End Class
 End Namespace
