@@ -16,8 +16,7 @@ Public Class Me_UIEnumeratePorts
     Private Const LPORTSTATE_ISUSB = 1  '// USB Port vs OEM 
     Private Const LPORTSTATE_INUSE = 2   '// 1-in use
     ''' <summary>
-    ''' This also fixes the grid at rows COM 001 to COM 200, and the literal 199 in
-    ''' VisualizzaEnumerazionePorte must follow it.
+    ''' This also fixes the grid at rows COM 001 to COM 200.
     ''' </summary>
     Private Const ENUMERATE_MAXLIMITSPORTS As Integer = 200  '// Limits of Total Ports Controlled
     Private Const ENUMERATE_NPORT = 0
@@ -51,9 +50,9 @@ Public Class Me_UIEnumeratePorts
     Private bStatoCaricamentoLista_COM As Boolean = False
     Private DescButton_Confirm As String = ""
 
-    Private sBit_MODEM As Integer = 0
-    Private sBit_USB As Integer = 0
-    Private sBit_ISUSE As Integer = 0
+    Private nBit_MODEM As Integer = 0
+    Private nBit_USB As Integer = 0
+    Private nBit_ISUSE As Integer = 0
 
     Private sTextERROR_ISERROR As String = ""
     Private sTextERROR_ISWAIT As String = ""
@@ -307,18 +306,18 @@ Public Class Me_UIEnumeratePorts
                     Next
                     gridControl1.RefreshDataSource()
                     nRowDomustech = -1
-                    For Index = 0 To 199
-                        sBit_MODEM = 0
-                        sBit_USB = 0
-                        sBit_ISUSE = 0
+                    For Index = 0 To ENUMERATE_MAXLIMITSPORTS - 1
+                        nBit_MODEM = 0
+                        nBit_USB = 0
+                        nBit_ISUSE = 0
                         If _MESYSRES_ENUMPORTS.sEnumPorts(Index).bIsPresent Then
                             ' Grid row i is named COM i+1, so port N lands on row N-1, and only
                             ' ports 1 to 200 have a row. When two entries share a port number, the
                             ' later one overwrites the cells.
                             Dim nNameRow As Integer = _MESYSRES_ENUMPORTS.sEnumPorts(Index).nPort - 1 'Nome Porta.
-                            sBit_MODEM = CInt(IIf(_MESYSRES_ENUMPORTS.sEnumPorts(Index).bIsModem, 1, 0))
-                            sBit_USB = CInt(IIf(_MESYSRES_ENUMPORTS.sEnumPorts(Index).bIsUSB, 1, 0))
-                            sBit_ISUSE = CInt(IIf(_MESYSRES_ENUMPORTS.sEnumPorts(Index).bIsOpened, 1, 0))
+                            nBit_MODEM = CInt(IIf(_MESYSRES_ENUMPORTS.sEnumPorts(Index).bIsModem, 1, 0))
+                            nBit_USB = CInt(IIf(_MESYSRES_ENUMPORTS.sEnumPorts(Index).bIsUSB, 1, 0))
+                            nBit_ISUSE = CInt(IIf(_MESYSRES_ENUMPORTS.sEnumPorts(Index).bIsOpened, 1, 0))
                             Dim sDescString As String = _MESYSRES_ENUMPORTS.sEnumPorts(Index).sDesc
                             ' Outside Windows 10, the preferred row is the one whose description
                             ' contains "DOMUSTECH FREE", and that description is replaced
@@ -339,13 +338,13 @@ Public Class Me_UIEnumeratePorts
                             ' This suffix must keep containing SSYSTEMPORT, because
                             ' VisualizzaDettaglio looks for it to refuse COM1 and COM2 unless
                             ' system ports are allowed.
-                            If _MESYSRES_ENUMPORTS.sEnumPorts(Index).nPort >= 1 And _MESYSRES_ENUMPORTS.sEnumPorts(Index).nPort <= 2 Then sDescString &= "  [System Port]"
+                            If _MESYSRES_ENUMPORTS.sEnumPorts(Index).nPort >= 1 And _MESYSRES_ENUMPORTS.sEnumPorts(Index).nPort <= 2 Then sDescString &= "  " & SSYSTEMPORT
                             gridView1.SetRowCellValue(gridView1.GetRowHandle(nNameRow), dtColumn2.ColumnName, sDescString)
                             gridView1.SetRowCellValue(gridView1.GetRowHandle(nNameRow), dtColumn3.ColumnName, _MESYSRES_ENUMPORTS.sEnumPorts(Index).sHwID)
                             ' Flags are stored as "modem|usb|inuse", so "0|1|1" is a USB port in
                             ' use. RowCellStyle and VisualizzaDettaglio read index 2 as the in-use
                             ' flag.
-                            gridView1.SetRowCellValue(gridView1.GetRowHandle(nNameRow), dtColumn4.ColumnName, sBit_MODEM & "|" & sBit_USB & "|" & sBit_ISUSE)
+                            gridView1.SetRowCellValue(gridView1.GetRowHandle(nNameRow), dtColumn4.ColumnName, nBit_MODEM & "|" & nBit_USB & "|" & nBit_ISUSE)
                         End If
                     Next
                     gridControl1.Refresh()
@@ -376,7 +375,7 @@ Public Class Me_UIEnumeratePorts
     ''' <summary>
     ''' On cancel, the caller sees DialogResult.No and MEPORTS_StatusDoorCanceledRecognition True.
     ''' </summary>
-    Private Sub BT_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_2.Click
+    Private Sub BT_2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_2.Click
         Me.DialogResult = DialogResult.No
         _GetRiconoscimentoPortaAnnullata = True
         Me.Close()
@@ -396,7 +395,7 @@ Public Class Me_UIEnumeratePorts
         If e.RowHandle < 0 Then Return
         Try
             If gridView1.GetDataRow(e.RowHandle)(3).ToString.Trim.Length > 0 Then
-                Dim Hbits() As String = gridView1.GetDataRow(e.RowHandle)(3).ToString.Split(CChar("|"))
+                Dim Hbits() As String = gridView1.GetDataRow(e.RowHandle)(3).ToString.Split("|"c)
                 If Hbits(2) = "1" Then ' porta utilizzata!!!!
                     If e.Column.FieldName = dtColumn1.ColumnName Then
                         e.Appearance.BackColor2 = Color.LightSalmon
@@ -442,7 +441,7 @@ Public Class Me_UIEnumeratePorts
             If row(1).ToString.Trim.Length > 0 Then bPortaDisponibile = True
             If row(3).ToString.Trim.Length > 0 Then
                 Dim Hbits() As String = Split(row(3).ToString(), "|")
-                Is_INUSE.Checked = CBool(IIf(Hbits(2) = "1", True, False)) ' porta utilizzata!!!!
+                Is_INUSE.Checked = Hbits(2) = "1" ' porta utilizzata!!!!
             Else
                 Is_INUSE.Checked = False
             End If
@@ -506,11 +505,8 @@ Public Class Me_UIEnumeratePorts
 
 #Region "Enumerate Serial Ports Objects"
     Private Sub Me_SystemEnumeratePortsRELOAD()
-        Dim bSystemVMI_Win32_SerialPort_Present As Boolean = False
-        Dim sName As String
-        Dim nPort As String
+        Dim sPort As String
         Dim bIsUSBDEV As Boolean = False
-        Dim bWindows10 As Boolean = False
         Dim bIsCOM_OK As Boolean = False
         PassoXTimer_Win32PnPEntity = False
         PassoXTimer_Win32SerialPort = False
@@ -530,7 +526,6 @@ Public Class Me_UIEnumeratePorts
         Dim objCol As ManagementObjectCollection
         Dim objMgmt As ManagementObjectSearcher
         Dim obj As ManagementObject
-        bWindows10 = True
         ' With this option both Win32_PnpEntity and Win32_SerialPort are read, so a port reported
         ' by both gets two entries.
         If _bUseVMI_PnpEntity Then
@@ -544,16 +539,15 @@ Public Class Me_UIEnumeratePorts
                 bIsCOM_OK = False
                 bIsCOM_OK = obj.Properties("Name").Value.ToString().ToUpper().Contains("(COM") AndAlso obj.Properties("Status").Value.ToString().ToUpper().Contains("OK")
                 If bIsCOM_OK Then
-                    sName = obj.Properties("Name").Value.ToString()
                     ' Takes the text after "(COM" and drops the closing bracket. For example, "USB
                     ' Serial Device (COM7)" gives "7)" and then "7".
-                    nPort = obj.Properties("Name").Value.ToString().Substring(obj.Properties("Name").Value.ToString.IndexOf("(COM") + 4)
-                    nPort = nPort.TrimEnd(CChar(")"))
+                    sPort = obj.Properties("Name").Value.ToString().Substring(obj.Properties("Name").Value.ToString.IndexOf("(COM") + 4)
+                    sPort = sPort.TrimEnd(")"c)
 
                     bIsUSBDEV = False
                     ' This is a case-sensitive match on the device name.
                     If obj.Properties("Name").Value.ToString().Contains("USB") Then bIsUSBDEV = True
-                    InsertValueInto_MySystemEnumeratePort(CInt(nPort), obj.Properties("DeviceID").Value.ToString(), obj.Properties("Description").Value.ToString(), bIsUSBDEV, False, VerifyIfComPortISOpened(CInt(nPort)))
+                    InsertValueInto_MySystemEnumeratePort(CInt(sPort), obj.Properties("DeviceID").Value.ToString(), obj.Properties("Description").Value.ToString(), bIsUSBDEV, False, VerifyIfComPortISOpened(CInt(sPort)))
                 End If
             Next
         End If
@@ -567,13 +561,12 @@ Public Class Me_UIEnumeratePorts
             bIsCOM_OK = False
             bIsCOM_OK = obj.Properties("Name").Value.ToString().ToUpper().Contains("(COM") AndAlso obj.Properties("Status").Value.ToString().ToUpper().Contains("OK")
             If bIsCOM_OK Then
-                sName = obj.Properties("Name").Value.ToString()
-                nPort = obj.Properties("Name").Value.ToString().Substring(obj.Properties("Name").Value.ToString.IndexOf("(COM") + 4)
-                nPort = nPort.TrimEnd(CChar(")"))
+                sPort = obj.Properties("Name").Value.ToString().Substring(obj.Properties("Name").Value.ToString.IndexOf("(COM") + 4)
+                sPort = sPort.TrimEnd(")"c)
 
                 bIsUSBDEV = False
                 If obj.Properties("Name").Value.ToString().Contains("USB") Then bIsUSBDEV = True
-                InsertValueInto_MySystemEnumeratePort(CInt(nPort), obj.Properties("DeviceID").Value.ToString(), obj.Properties("Description").Value.ToString(), bIsUSBDEV, False, VerifyIfComPortISOpened(CInt(nPort)))
+                InsertValueInto_MySystemEnumeratePort(CInt(sPort), obj.Properties("DeviceID").Value.ToString(), obj.Properties("Description").Value.ToString(), bIsUSBDEV, False, VerifyIfComPortISOpened(CInt(sPort)))
             End If
         Next
         PassoXTimer_Win32SerialPort = True
@@ -668,7 +661,7 @@ Public Class Me_UIEnumeratePorts
         End If
     End Sub
 
-    Private Sub MeAbout_MouseMove(sender As Object, e As MouseEventArgs) Handles Me.MouseMove, TableLayoutPanel1.MouseMove, Label_TEXT.MouseMove, LabelControl1.MouseMove, LabelControl2.MouseMove, Label_APP.MouseMove, Label_TXT_DESCRIPT.MouseMove, Label_TXT_INUSE.MouseMove, Label_TXT_PARAMS.MouseMove
+    Private Sub MeUIEnumeratePorts_MouseMove(sender As Object, e As MouseEventArgs) Handles Me.MouseMove, TableLayoutPanel1.MouseMove, Label_TEXT.MouseMove, LabelControl1.MouseMove, LabelControl2.MouseMove, Label_APP.MouseMove, Label_TXT_DESCRIPT.MouseMove, Label_TXT_INUSE.MouseMove, Label_TXT_PARAMS.MouseMove
         If e.Button = System.Windows.Forms.MouseButtons.Left Then
             MeUIEnumeratePorts_Point = MousePosition
             MeUIEnumeratePorts_Point.X = MeUIEnumeratePorts_Point.X - MeUIEnumeratePorts_X
@@ -681,7 +674,7 @@ Public Class Me_UIEnumeratePorts
     ''' left button is down. For example, with the form at (100,100), a press at (130,110) gives an
     ''' offset of (30,10), and moving the cursor to (200,150) puts the form at (170,140).
     ''' </summary>
-    Private Sub MeAbout_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown, TableLayoutPanel1.MouseDown, Label_TEXT.MouseDown, LabelControl1.MouseDown, LabelControl2.MouseDown, Label_APP.MouseDown, Label_TXT_DESCRIPT.MouseDown, Label_TXT_INUSE.MouseDown, Label_TXT_PARAMS.MouseDown
+    Private Sub MeUIEnumeratePorts_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown, TableLayoutPanel1.MouseDown, Label_TEXT.MouseDown, LabelControl1.MouseDown, LabelControl2.MouseDown, Label_APP.MouseDown, Label_TXT_DESCRIPT.MouseDown, Label_TXT_INUSE.MouseDown, Label_TXT_PARAMS.MouseDown
         MeUIEnumeratePorts_X = MousePosition.X - Me.Location.X
         MeUIEnumeratePorts_Y = MousePosition.Y - Me.Location.Y
     End Sub
