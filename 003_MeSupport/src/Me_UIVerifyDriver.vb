@@ -82,8 +82,7 @@ Public Class Me_UIVerifyDriver
         sConfigProtocolValueItem_0 = sConfigProtocolItem(0)
         sConfigProtocolValueItem_1 = sConfigProtocolItem(1)
 
-        Dim Par As String = sConfigProtocolValueItem_1
-        Dim sConfigProtocolKeyItem() As String = Par.Split("#"c)
+        Dim sConfigProtocolKeyItem() As String = sConfigProtocolValueItem_1.Split("#"c)
 
         ' The array alternates names and values: "A=1#B=2" gives (0)=A, (1)=1, (2)=B, (3)=2. The
         ' driver check reads indexes 0 to 3, so the setting needs at least two pairs, and each
@@ -120,7 +119,7 @@ Public Class Me_UIVerifyDriver
     Private Sub GO_VerificaPresenzaDriver()
         If Not _formShowingArrived Then Exit Sub
         Dim FlagDriverPresent As Boolean = False
-        Dim bDialogResult As System.Windows.Forms.DialogResult = Windows.Forms.DialogResult.No
+        Dim nDialogResult As System.Windows.Forms.DialogResult = Windows.Forms.DialogResult.No
 
         SplashScreenPorts.ShowWaitForm()
         SplashScreenPorts.SetWaitFormCaption("DRAVEVIO SpA")
@@ -128,10 +127,10 @@ Public Class Me_UIVerifyDriver
 
         If Not VerificaPresenzaDriver() Then
             FlagDriverPresent = False
-            bDialogResult = Windows.Forms.DialogResult.No
+            nDialogResult = Windows.Forms.DialogResult.No
         Else
             FlagDriverPresent = True
-            bDialogResult = Windows.Forms.DialogResult.Yes
+            nDialogResult = Windows.Forms.DialogResult.Yes
         End If
         Me_Utilities.MeUtilities_SleepSec(2000)
 
@@ -147,7 +146,7 @@ Public Class Me_UIVerifyDriver
 
         ' DialogResult is set before Close, so ShowDialog returns Yes when the driver is found and
         ' No otherwise.
-        Me.DialogResult = bDialogResult
+        Me.DialogResult = nDialogResult
         Me.Close()
 
     End Sub
@@ -164,7 +163,6 @@ Public Class Me_UIVerifyDriver
             ' 'GESTIONE COMPORT 
             '------------------
             Dim Key As Microsoft.Win32.RegistryKey = Nothing, SubKey As Microsoft.Win32.RegistryKey
-            Dim iCom As Integer = -1
             Dim listaCom() As String = {}
             Dim i As Integer
             Dim nameProtocolString As String = ""
@@ -179,7 +177,6 @@ Public Class Me_UIVerifyDriver
                 ' There is one flag per pair: 4 array entries give 2 flags (indexes 0 and 1). c
                 ' restarts at 0 for each subkey. Only d above zero matters for the result.
                 ReDim CompareValueEquals(((sConfigProtocolKeyNameArray.Length / 2) - 1))
-                iCom = -1
                 Key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(sConfigProtocolValueItem_0, False)
                 If Not Key Is Nothing Then
 
@@ -196,13 +193,13 @@ Public Class Me_UIVerifyDriver
 
                                 If Not SubKey Is Nothing Then
                                     c = 0
-                                    Dim RegistryGetStringValueUno As String = Verify_RegistryGetStringOnlyEnumerate(nameProtocolString, _
+                                    Dim RegistryGetStringValueFirstPair As String = Verify_RegistryGetStringOnlyEnumerate(nameProtocolString, _
                                                                                                           sConfigProtocolKeyNameArray(0))
-                                    Dim RegistryGetStringValueQuattro As String = Verify_RegistryGetStringOnlyEnumerate(nameProtocolString, _
+                                    Dim RegistryGetStringValueSecondPair As String = Verify_RegistryGetStringOnlyEnumerate(nameProtocolString, _
                                                                                                           sConfigProtocolKeyNameArray(2))
 
-                                    If RegistryGetStringValueUno.Trim = sConfigProtocolKeyNameArray(1).Trim AndAlso _
-                                                            RegistryGetStringValueQuattro.Trim = sConfigProtocolKeyNameArray(3).Trim Then
+                                    If RegistryGetStringValueFirstPair.Trim = sConfigProtocolKeyNameArray(1).Trim AndAlso _
+                                                            RegistryGetStringValueSecondPair.Trim = sConfigProtocolKeyNameArray(3).Trim Then
                                         ' For a system directory "C:\Windows\system32" and InfPath
                                         ' "oem5.inf", the result is "C:\Windows\inf\oem5.inf".
                                         Infpath = Environment.SystemDirectory.Replace("system32", "inf\") & Verify_RegistryGetStringOnlyEnumerate(nameProtocolString, _
@@ -281,7 +278,7 @@ Public Class Me_UIVerifyDriver
     ''' a click at (130,110), the offset is (30,10). Moving the cursor to (200,150) puts the form at
     ''' (170,140).
     ''' </summary>
-    Private Sub MeAbout_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove, LabelControl1.MouseMove, LabelControl2.MouseMove, Label_APP.MouseMove, Label_TEXT.MouseMove
+    Private Sub Me_UIVerifyDriver_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove, LabelControl1.MouseMove, LabelControl2.MouseMove, Label_APP.MouseMove, Label_TEXT.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Me_UIVerifyDriver_Point = MousePosition
             Me_UIVerifyDriver_Point.X -= Me_UIVerifyDriver_X
@@ -293,7 +290,7 @@ Public Class Me_UIVerifyDriver
     ''' Stores the cursor offset from the form's corner so that MouseMove can drag the borderless
     ''' form.
     ''' </summary>
-    Private Sub MeAbout_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown, LabelControl1.MouseDown, LabelControl2.MouseDown, Label_APP.MouseDown, Label_TEXT.MouseDown
+    Private Sub Me_UIVerifyDriver_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown, LabelControl1.MouseDown, LabelControl2.MouseDown, Label_APP.MouseDown, Label_TEXT.MouseDown
         Me_UIVerifyDriver_X = MousePosition.X - Me.Location.X
         Me_UIVerifyDriver_Y = MousePosition.Y - Me.Location.Y
     End Sub
