@@ -220,8 +220,7 @@ Public Class MeAbout
         ' The third column holds the index into Assembly_List, not the row position. The row must
         ' be a real data row: a null row fails here.
         Dim index As Integer = CInt(row(2).ToString)
-        Dim resulter As String = AssemblyExtension.GetDescriptionOfReferenceAssembly(Assembly_List(index))
-        TextBoxDescription.Text = resulter
+        TextBoxDescription.Text = AssemblyExtension.GetDescriptionOfReferenceAssembly(Assembly_List(index))
 
     End Sub
 

@@ -108,7 +108,7 @@ Public Class MessageShow
     ''' <summary>
     ''' 1 gives BT_1 and 2 gives BT_2. Any other value, including the default 3, gives BT_3.
     ''' </summary>
-    Private Function RetrySimpleButtonDefault() As DevExpress.XtraEditors.SimpleButton
+    Private Function GetDefaultSimpleButton() As DevExpress.XtraEditors.SimpleButton
         Select Case _MbDefaultButton
             Case 1
                 Return BT_1
@@ -141,7 +141,7 @@ Public Class MessageShow
 
     Private Sub MessageShow_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         ' BT_3 is the rightmost button (column 5), BT_2 the middle one and BT_1 the left one. Each
-        ' mode's captions here must match the result that BT_3_Click assigns to the same button.
+        ' mode's captions here must match the result that BT_321_Click assigns to the same button.
         If Not _bButtonsNoShowing Then
             Select Case _mbButtons
                 Case Windows.Forms.MessageBoxButtons.AbortRetryIgnore
@@ -224,10 +224,10 @@ Public Class MessageShow
         _formShowingArrived = True
 
         If Not _bButtonsNoShowing Then
-            '----imposta focus su Retry Simple Button default-------------------------------------------
-            RetrySimpleButtonDefault.Select()
-            RetrySimpleButtonDefault.Appearance.BackColor = _apparenceDefaultButtonColor
-            RetrySimpleButtonDefault.Appearance.BackColor2 = _apparenceDefaultButtonColor
+            '----imposta focus su Simple Button default-------------------------------------------
+            GetDefaultSimpleButton.Select()
+            GetDefaultSimpleButton.Appearance.BackColor = _apparenceDefaultButtonColor
+            GetDefaultSimpleButton.Appearance.BackColor2 = _apparenceDefaultButtonColor
         End If
 
     End Sub
@@ -251,7 +251,7 @@ Public Class MessageShow
     ''' The cases compare control names as strings, so renaming a button silently drops its result.
     ''' A mode with no case for the clicked button closes without setting DialogResult.
     ''' </summary>
-    Private Sub BT_3_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BT_3.Click, BT_2.Click, BT_1.Click
+    Private Sub BT_321_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BT_3.Click, BT_2.Click, BT_1.Click
 
         ' Clicks that arrive before MessageShow_Shown has finished are ignored.
         If Not _formShowingArrived Then Exit Sub
@@ -339,7 +339,7 @@ Public Class MessageShow
 
         mybtn.Appearance.BackColor = _apparenceDefaultButtonColor
         mybtn.Appearance.BackColor2 = _apparenceDefaultButtonColor
-        ' Only the focused button's text is made white here. MessageShow_LostFocus, which runs on
+        ' Only the focused button's text is made white here. BT_321_LostFocus, which runs on
         ' the button losing focus, sets every caption back to black.
         mybtn.Appearance.ForeColor = Color.White
     End Sub
