@@ -9,12 +9,11 @@ Module AssemblyExtension
         If list Is Nothing Then
             Throw New System.ArgumentNullException("Destination List")
         End If
-        list.Add(sourceAssembly.[GetName]())
+        list.Add(sourceAssembly.GetName())
         If allowGacAssembly OrElse Not sourceAssembly.GlobalAssemblyCache Then
             For Each referencedAssemblyName As System.Reflection.AssemblyName In sourceAssembly.GetReferencedAssemblies()
-                Dim name As System.Reflection.AssemblyName = referencedAssemblyName
-                If list.Where(Function(a) a.FullName = name.FullName).[Select](Function(a) a).Count() = 0 Then
-                    Dim referencedAssembly As System.Reflection.Assembly = System.Reflection.Assembly.Load(name.FullName)
+                If list.Where(Function(a) a.FullName = referencedAssemblyName.FullName).Count() = 0 Then
+                    Dim referencedAssembly As System.Reflection.Assembly = System.Reflection.Assembly.Load(referencedAssemblyName.FullName)
                     GetAllReferenceAssemblies(referencedAssembly, allowGacAssembly, list)
                 End If
             Next
